@@ -31,11 +31,6 @@ namespace UnityEngine
         }
     }
 
-    public static class Mathf
-    {
-        public static int CeilToInt(float f) => (int)Math.Ceiling(f);
-    }
-
     public class Component
     {
         public GameObject gameObject { get; internal set; }

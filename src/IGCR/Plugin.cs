@@ -22,6 +22,7 @@ namespace IGCR
         public static bool allcardssummoned = false;
         public Vector3 spawnpoint = new Vector3(-6.5f, 6.0f, 0f);
         public Quaternion angle = new Quaternion(0, 0, 0, 0);
+        private static readonly System.Random random = new System.Random();
 
         /// <summary>
         /// Runs every frame, and only in the three named scenes. Each of the four opponent slots
@@ -39,10 +40,9 @@ namespace IGCR
                     // swapped from being swapped again on every later frame.
                     if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).gameObject.GetComponent<PlayableCard>().Info.description != "randomized")
                     {
-                        // The seed is millisecond times second, so it ranges from 0 to 999 * 59 =
-                        // 58941. For example, 500 ms at second 30 gives 15000. Only Nature temple
-                        // cards are drawn.
-                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).SetInfo(CardLoader.GetRandomChoosableCard(UnityEngine.Mathf.CeilToInt(DateTime.UtcNow.Millisecond * DateTime.UtcNow.Second), CardTemple.Nature));
+                        // Each card gets a seed of its own from random, so cards queued in the same
+                        // frame are drawn apart. Only Nature temple cards are drawn.
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
                         (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
                     }
@@ -53,7 +53,7 @@ namespace IGCR
                 {
                     if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).gameObject.GetComponent<PlayableCard>().Info.description != "randomized")
                     {
-                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).SetInfo(CardLoader.GetRandomChoosableCard(UnityEngine.Mathf.CeilToInt(DateTime.UtcNow.Millisecond * DateTime.UtcNow.Second), CardTemple.Nature));
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
                         (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
                     }
@@ -62,7 +62,7 @@ namespace IGCR
                 {
                     if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).gameObject.GetComponent<PlayableCard>().Info.description != "randomized")
                     {
-                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).SetInfo(CardLoader.GetRandomChoosableCard(UnityEngine.Mathf.CeilToInt(DateTime.UtcNow.Millisecond * DateTime.UtcNow.Second), CardTemple.Nature));
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
                         (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
                     }
@@ -71,7 +71,7 @@ namespace IGCR
                 {
                     if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).gameObject.GetComponent<PlayableCard>().Info.description != "randomized")
                     {
-                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).SetInfo(CardLoader.GetRandomChoosableCard(UnityEngine.Mathf.CeilToInt(DateTime.UtcNow.Millisecond * DateTime.UtcNow.Second), CardTemple.Nature));
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
                         (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
                     }

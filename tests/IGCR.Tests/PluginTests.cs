@@ -1,3 +1,4 @@
+using System.Linq;
 using DiskCardGame;
 using IGCR;
 using UnityEngine;
@@ -39,6 +40,24 @@ public class PluginTests
             Assert.Equal("randomized", Queued(slot).Info.description);
         }
         Assert.Null(Queued(2));
+    }
+
+    [Fact]
+    public void CardsQueuedInTheSameFrameAreDrawnApart()
+    {
+        var host = LoadInScene("GBC_CardBattle");
+        var framesAllAlike = 0;
+        for (var frame = 0; frame < 10; frame++)
+        {
+            var frameBoard = BoardManager.Instance = new BoardManager();
+            foreach (var slot in frameBoard.opponentSlots)
+                frameBoard.QueueCardForSlot(new CardInfo { name = "Rock" }, slot);
+            host.SendMessage("Update");
+            if (frameBoard.opponentSlots.Select(slot => frameBoard.GetCardQueuedForSlot(slot).Info.name).Distinct().Count() == 1)
+                framesAllAlike++;
+        }
+        // Four independent picks from three cards are all alike in one frame of 27.
+        Assert.True(framesAllAlike < 5);
     }
 
     [Fact]
