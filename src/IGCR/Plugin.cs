@@ -1,4 +1,3 @@
-using System;
 using UnityEngine;
 using BepInEx;
 using BepInEx.Logging;
@@ -44,7 +43,7 @@ namespace IGCR
                         // frame are drawn apart. Only Nature temple cards are drawn.
                         BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
-                        (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[0]).gameObject.GetComponent<PlayableCard>().Info.description = "randomized";
                     }
                 }
             // Same check as slot 0, for slot 1. The marker must be set after SetInfo, because
@@ -55,7 +54,7 @@ namespace IGCR
                     {
                         BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
-                        (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[1]).gameObject.GetComponent<PlayableCard>().Info.description = "randomized";
                     }
                 }
             if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]) != null)
@@ -64,7 +63,7 @@ namespace IGCR
                     {
                         BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
-                        (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[2]).gameObject.GetComponent<PlayableCard>().Info.description = "randomized";
                     }
                 }
             if (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]) != null)
@@ -73,7 +72,7 @@ namespace IGCR
                     {
                         BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).SetInfo(CardLoader.GetRandomChoosableCard(random.Next(), CardTemple.Nature));
                         
-                        (BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).gameObject.GetComponent<PlayableCard>()).Info.description = "randomized";
+                        BoardManager.Instance.GetCardQueuedForSlot(BoardManager.Instance.opponentSlots[3]).gameObject.GetComponent<PlayableCard>().Info.description = "randomized";
                     }
                 }
             }
